@@ -32,7 +32,7 @@ Public Class Main
             ' Only these three cities use the DSF layout; every other city falls to SyraLor,
             ' so a new DSF city must be added to this Case.
             Select Case municipio
-                Case Municipio.Bento_Goncalves, Municipio.São_Paulo, Municipio.Joaçaba
+                Case Municipio.CampoGrande, Municipio.Teresina, Municipio.HomologacaoDSF
                     pLoteRps = New DSFLoteRPS(txtArquivo.Text, municipio)
                 Case Else
                     pLoteRps = New SyraLorLoteRPS(txtArquivo.Text, municipio)

@@ -14,6 +14,8 @@ Public Interface LoteRPSBase
 
     Property NumeroLote() As String
     Property InscricaoMunicipalLote() As String
+    Property CnpjLote() As String
+    Property QuantidadeRps() As String
 
 End Interface
 End Namespace

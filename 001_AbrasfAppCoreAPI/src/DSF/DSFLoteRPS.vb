@@ -54,7 +54,7 @@ Public Class DSFLoteRPS
     End Property
 
     Private pCPFCNPJRemetente As String
-    Property CnpjLote() As String
+    Property CnpjLote() As String Implements LoteRPSBase.CnpjLote
         Get
             Return pCPFCNPJRemetente
         End Get
@@ -107,7 +107,7 @@ Public Class DSFLoteRPS
     ''' <summary>
     ''' Derived from ListaRPS on every read. Assigning to it has no effect.
     ''' </summary>
-    Property QuantidadeRps() As String
+    Property QuantidadeRps() As String Implements LoteRPSBase.QuantidadeRps
         Get
             Return pListaRPS.Count
         End Get
@@ -388,13 +388,13 @@ Public Class DSFLoteRPS
             Dim sucesso As Boolean
 
             Dim nsm As New XmlNamespaceManager(xml.NameTable)
-            nsm.AddNamespace("ns1", "lote")
+            nsm.AddNamespace("ns1", "http://localhost/WsNFe")
 
-            header = xml.SelectSingleNode("ns1:RetornoEnvioLoteRPS/Cabecalho", nsm)
+            header = xml.SelectSingleNode("ns1:RetornoConsultaLote/Cabecalho", nsm)
 
             NumeroLote = Long.Parse(header.SelectSingleNode("NumeroLote", nsm).InnerText)
 
-            sucesso = Boolean.Parse(xml.SelectSingleNode("ns1:RetornoEnvioLoteRPS/Cabecalho/Sucesso", nsm).InnerText)
+            sucesso = Boolean.Parse(xml.SelectSingleNode("ns1:RetornoConsultaLote/Cabecalho/Sucesso", nsm).InnerText)
 
             If sucesso Then
                 Situacao = "Processado com Sucesso"
@@ -478,19 +478,9 @@ Public Class DSFLoteRPS
     ''' </summary>
     Function GerarDataTableRps() As DataTable Implements LoteRPSBase.GerarDataTableRps
 
-        Dim dt As New DataTable
+        Dim dt As DataTable = Util.NovaTabelaRps()
         Dim row As DataRow
         Dim rps As AbrasfAppCoreAPI.DSF.DSFRPS
-        With dt.Columns
-            .Add("NumeroRPS", GetType(String))
-            .Add("CpfCnpjTomador", GetType(String))
-            .Add("RazaoSocialTomador", GetType(String))
-            .Add("ValorLiquido", GetType(Decimal))
-            .Add("ValorImposto", GetType(Decimal))
-            .Add("Retido", GetType(String))
-            .Add("Aliquota", GetType(Decimal))
-            .Add("DtEmissao", GetType(DateTime))
-        End With
 
         For Each rps In ListaRPS
 
