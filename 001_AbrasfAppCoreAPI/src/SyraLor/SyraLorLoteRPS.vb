@@ -19,39 +19,13 @@ Public Class SyraLorLoteRPS
     Private pArquivo() As String
     Private pMunicipio As Municipio
     Private pListaRPS As New List(Of SyraLorRPS)
-    Private pNumeroLote As String
-    Private pCnpjLote As String
-    Private pInscricaoMunicipalLote As String
     Private pProtocolo As String
 
 #Region "Propriedades principais"
 
-    Property NumeroLote() As String Implements LoteRPSBase.NumeroLote
-        Get
-            Return pNumeroLote
-        End Get
-        Set(ByVal value As String)
-            pNumeroLote = value
-        End Set
-    End Property
-
-    Property CnpjLote() As String Implements LoteRPSBase.CnpjLote
-        Get
-            Return pCnpjLote
-        End Get
-        Set(ByVal value As String)
-            pCnpjLote = value
-        End Set
-    End Property
-
-    Property InscricaoMunicipalLote() As String Implements LoteRPSBase.InscricaoMunicipalLote
-        Get
-            Return pInscricaoMunicipalLote
-        End Get
-        Set(ByVal value As String)
-            pInscricaoMunicipalLote = value
-        End Set
-    End Property
+    Property NumeroLote As String Implements LoteRPSBase.NumeroLote
+    Property CnpjLote As String Implements LoteRPSBase.CnpjLote
+    Property InscricaoMunicipalLote As String Implements LoteRPSBase.InscricaoMunicipalLote
 
     ''' <summary>
     ''' The number of RPS read. Assigning to it has no effect.
@@ -86,9 +60,9 @@ Public Class SyraLorLoteRPS
         If cabecalho Is Nothing Then
             Throw New LoteRPSInvalidoException("Linha de Cabeçalho ausente no arquivo.")
         End If
-        pNumeroLote = cabecalho.Substring(3, 15).Trim
-        pCnpjLote = cabecalho.Substring(18, 14).Trim
-        pInscricaoMunicipalLote = cabecalho.Substring(32, 15).Trim
+        NumeroLote = cabecalho.Substring(3, 15).Trim
+        CnpjLote = cabecalho.Substring(18, 14).Trim
+        InscricaoMunicipalLote = cabecalho.Substring(32, 15).Trim
 
         ' Description, intermediary and construction lines belong to the last RPS read before
         ' them; any of them before the first RPS, and unknown codes, are skipped.
@@ -123,50 +97,16 @@ Public Class SyraLorLoteRPS
     Public Class SyraLorWebServiceEnvioRetorno
         Implements RetornoEnvioBase
 
-        Private pNumeroLote As Integer
-        Property NumeroLote() As Integer Implements RetornoEnvioBase.NumeroLote
-            Get
-                Return pNumeroLote
-            End Get
-            Set(ByVal value As Integer)
-                pNumeroLote = value
-            End Set
-        End Property
-
-        Private pDataEnvio As String
-        Property DataEnvio() As String Implements RetornoEnvioBase.DataEnvio
-            Get
-                Return pDataEnvio
-            End Get
-            Set(ByVal value As String)
-                pDataEnvio = value
-            End Set
-        End Property
-
-        Private pProtocolo As String
-        Property Protocolo() As String Implements RetornoEnvioBase.Protocolo
-            Get
-                Return pProtocolo
-            End Get
-            Set(ByVal value As String)
-                pProtocolo = value
-            End Set
-        End Property
+        Property NumeroLote As Integer Implements RetornoEnvioBase.NumeroLote
+        Property DataEnvio As String Implements RetornoEnvioBase.DataEnvio
+        Property Protocolo As String Implements RetornoEnvioBase.Protocolo
 
     End Class
 
     Public Class SyraLorWebServiceReciboRetorno
         Implements RetornoReciboBase
 
-        Private pSituacao As String
-        Property Situacao() As String Implements RetornoReciboBase.Situacao
-            Get
-                Return pSituacao
-            End Get
-            Set(ByVal value As String)
-                pSituacao = value
-            End Set
-        End Property
+        Property Situacao As String Implements RetornoReciboBase.Situacao
 
         ''' <summary>
         ''' Reads the reply's Situacao code: 1 not received, 2 not processed, 3 processed with
@@ -212,11 +152,11 @@ Public Class SyraLorLoteRPS
             .WriteStartElement("EnviarLoteRpsEnvio", My.Resources.SyraLorEnviarLoteRpsEnvioSchemaUri)
             .WriteAttributeString("xmlns", "tc", Nothing, ns)
             .WriteStartElement("LoteRps")
-            .WriteElementString("NumeroLote", ns, pNumeroLote)
+            .WriteElementString("NumeroLote", ns, NumeroLote)
             .WriteStartElement("CpfCnpj", ns)
-            .WriteElementString(If(pCnpjLote.Length = 11, "Cpf", "Cnpj"), ns, pCnpjLote)
+            .WriteElementString(If(CnpjLote.Length = 11, "Cpf", "Cnpj"), ns, CnpjLote)
             .WriteEndElement()
-            .WriteElementString("InscricaoMunicipal", ns, pInscricaoMunicipalLote)
+            .WriteElementString("InscricaoMunicipal", ns, InscricaoMunicipalLote)
             .WriteElementString("QuantidadeRps", ns, QuantidadeRps)
             .WriteStartElement("ListaRps", ns)
             For Each rps As SyraLorRPS In pListaRPS
@@ -248,13 +188,13 @@ Public Class SyraLorLoteRPS
         envios.Salvar()
 
         Return New SyraLorWebServiceEnvioRetorno With {
-            .NumeroLote = CInt(pNumeroLote),
+            .NumeroLote = CInt(NumeroLote),
             .DataEnvio = DateTime.Parse(resposta.GetElementsByTagName("DataRecebimento", "*")(0).InnerText),
             .Protocolo = pProtocolo}
     End Function
 
     Function ConsultarRecibo() As RetornoReciboBase Implements LoteRPSBase.ConsultarRecibo
-        Return SyraLorEnvioRPSWebService.ConsultarRecibo(pMunicipio, pProtocolo, pCnpjLote)
+        Return SyraLorEnvioRPSWebService.ConsultarRecibo(pMunicipio, pProtocolo, CnpjLote)
     End Function
 
 #End Region
