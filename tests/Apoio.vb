@@ -30,25 +30,44 @@ Module Apoio
         Return arquivo
     End Function
 
+    Private certificado As X509Certificate2
+
     ''' <summary>
     ''' Makes a self-signed certificate with openssl and puts it, with its key, in Mono's personal
-    ''' store with certmgr, as the README tells a user to; gives it back for removal.
+    ''' store with certmgr, as the README tells a user to; once a run, taken out when the run ends.
+    ''' Mono's store reads some keys back without them (about one in twenty), so a certificate
+    ''' whose key the store doesn't give back is replaced by a new one.
     ''' </summary>
-    Function CertificadoNoRepositorio() As X509Certificate2
-        Dim pasta = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
-        Directory.CreateDirectory(pasta)
-        Dim pfx = Path.Combine(pasta, "teste.pfx")
-        Executar("openssl", $"req -x509 -newkey rsa:2048 -nodes -keyout {pasta}/k.pem -out {pasta}/c.pem -days 2 -subj /CN=Teste")
-        Executar("openssl", $"pkcs12 -export -inkey {pasta}/k.pem -in {pasta}/c.pem -out {pfx} -passout pass:teste -keypbe PBE-SHA1-3DES -certpbe PBE-SHA1-3DES -macalg sha1")
-        Executar("certmgr", $"-add -c -p teste My {pfx}")
-        Return New X509Certificate2(pfx, "teste")
-    End Function
-
-    Sub RemoverDoRepositorio(ByVal certificado As X509Certificate2)
-        Dim repositorio As New X509Store(StoreName.My, StoreLocation.CurrentUser)
-        repositorio.Open(OpenFlags.ReadWrite)
-        repositorio.Remove(certificado)
-        repositorio.Close()
+    Sub CertificadoNoRepositorio()
+        If certificado IsNot Nothing Then Return
+        Dim tentativas As Integer = 0
+        While certificado Is Nothing
+            tentativas += 1
+            Dim pasta = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
+            Directory.CreateDirectory(pasta)
+            Dim pfx = Path.Combine(pasta, "teste.pfx")
+            Executar("openssl", $"req -x509 -newkey rsa:2048 -nodes -keyout {pasta}/k.pem -out {pasta}/c.pem -days 2 -subj /CN=Teste")
+            Executar("openssl", $"pkcs12 -export -inkey {pasta}/k.pem -in {pasta}/c.pem -out {pfx} -passout pass:teste -keypbe PBE-SHA1-3DES -certpbe PBE-SHA1-3DES -macalg sha1")
+            Executar("certmgr", $"-add -c -p teste My {pfx}")
+            Dim novo As New X509Certificate2(Path.Combine(pasta, "c.pem"))
+            Dim repositorio As New X509Store(StoreName.My, StoreLocation.CurrentUser)
+            repositorio.Open(OpenFlags.ReadWrite)
+            If repositorio.Certificates.Find(X509FindType.FindByThumbprint, novo.Thumbprint, False)(0).HasPrivateKey Then
+                certificado = novo
+            ElseIf tentativas < 5 Then
+                repositorio.Remove(novo)
+            Else
+                Throw New InvalidOperationException("O repositório do Mono não lê a chave dos certificados.")
+            End If
+            repositorio.Close()
+        End While
+        AddHandler AppDomain.CurrentDomain.ProcessExit,
+            Sub()
+                Dim repositorio As New X509Store(StoreName.My, StoreLocation.CurrentUser)
+                repositorio.Open(OpenFlags.ReadWrite)
+                repositorio.Remove(certificado)
+                repositorio.Close()
+            End Sub
     End Sub
 
     Private Sub Executar(ByVal programa As String, ByVal argumentos As String)

@@ -32,31 +32,23 @@ Public Class DsfTestes
 
     <Fact>
     Public Sub Enviar_AssinaEnviaEConsultaASituacao()
-        Dim certificado = CertificadoNoRepositorio()
-        Try
-            Dim lote As New DSFLoteRPS(Dados("dsf.txt"), Municipio.CampoGrande)
+        CertificadoNoRepositorio()
+        Dim lote As New DSFLoteRPS(Dados("dsf.txt"), Municipio.CampoGrande)
 
-            Dim envio = lote.Enviar()
+        Dim envio = lote.Enviar()
 
-            Assert.True(envio.NumeroLote > 0)
-            Assert.Equal(envio.NumeroLote.ToString, lote.NumeroLote)
-            Assert.Equal("Processado com Sucesso", lote.ConsultarRecibo().Situacao)
-        Finally
-            RemoverDoRepositorio(certificado)
-        End Try
+        Assert.True(envio.NumeroLote > 0)
+        Assert.Equal(envio.NumeroLote.ToString, lote.NumeroLote)
+        Assert.Equal("Processado com Sucesso", lote.ConsultarRecibo().Situacao)
     End Sub
 
     <Fact>
     Public Sub RespostasDeErro_DaoCodigoEMensagem()
-        Dim certificado = CertificadoNoRepositorio()
-        Try
-            ' A sender CPF/CNPJ that the service refuses; the RPS rules don't look at it.
-            Dim recusado As New DSFLoteRPS(Alterado("dsf.txt", Function(l) If(l.StartsWith("D91"), l.Remove(13, 14).Insert(13, "123".PadRight(14)), l)), Municipio.CampoGrande)
-            Dim erro = Assert.Throws(Of ErroNoEnvioDSFWebServiceException)(Function() recusado.Enviar())
-            Assert.Equal({"E46", "CPF/CNPJ do prestador inválido: '123'."}, {erro.CodigoErro, erro.Mensagem})
-        Finally
-            RemoverDoRepositorio(certificado)
-        End Try
+        CertificadoNoRepositorio()
+        ' A sender CPF/CNPJ that the service refuses; the RPS rules don't look at it.
+        Dim recusado As New DSFLoteRPS(Alterado("dsf.txt", Function(l) If(l.StartsWith("D91"), l.Remove(13, 14).Insert(13, "123".PadRight(14)), l)), Municipio.CampoGrande)
+        Dim erro = Assert.Throws(Of ErroNoEnvioDSFWebServiceException)(Function() recusado.Enviar())
+        Assert.Equal({"E46", "CPF/CNPJ do prestador inválido: '123'."}, {erro.CodigoErro, erro.Mensagem})
 
         Dim desconhecido As New DSFLoteRPS(Dados("dsf.txt"), Municipio.CampoGrande) With {.NumeroLote = "999999"}
         Dim consulta = Assert.Throws(Of ErroNaConsultaLoteDSFWebServiceException)(Function() desconhecido.ConsultarRecibo())

@@ -6,4 +6,14 @@ set -euo pipefail
 cd "$(dirname "$0")/.."
 dotnet build tests/Tests.vbproj -nologo -v q
 cd tests/bin/Debug/net48
-LANG=pt_BR.UTF-8 MONO_IOMAP=all timeout 1200 xvfb-run -a mono xunit.console.exe Tests.dll -appdomains denied -noshadow "$@"
+
+# Xvfb picks a free display and writes its number once it is ready; it is waited for at the
+# end, as a server still closing removes the socket of the next one on the same display.
+tela=$(mktemp)
+Xvfb -displayfd 3 -screen 0 1024x768x24 -nolisten tcp 3>"$tela" 2>/dev/null &
+xvfb=$!
+trap 'kill $xvfb; wait $xvfb || true; rm -f "$tela"' EXIT
+for _ in $(seq 100); do [ -s "$tela" ] && break; sleep 0.1; done
+export DISPLAY=":$(cat "$tela")"
+
+LANG=pt_BR.UTF-8 MONO_IOMAP=all timeout 1200 mono xunit.console.exe Tests.dll -appdomains denied -noshadow "$@"

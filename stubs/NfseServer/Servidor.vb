@@ -22,6 +22,9 @@ Public Module Servidor
     Private ReadOnly lotesAbrasf As New Dictionary(Of String, String())
     Private ReadOnly lotesDsf As New Dictionary(Of String, String())
     Private ultimoNumero As Integer
+    ' Protocols start with the server's start time, so they don't repeat those of an earlier run
+    ' that the program's send log may still list.
+    Private ReadOnly inicio As String = Now.ToString("yyMMddHHmmss")
     Private ReadOnly trava As New Object
 
     Sub Main(ByVal args() As String)
@@ -99,7 +102,7 @@ Public Module Servidor
         Dim erro As String() = ConferirLote(cpfCnpj, Texto(lote, "QuantidadeRps"), lote.GetElementsByTagName("Rps", "*").Count)
         If erro IsNot Nothing Then Return ErroAbrasf("EnviarLoteRpsResposta", erro)
 
-        Dim protocolo As String = NovoNumero()
+        Dim protocolo As String = inicio & NovoNumero().PadLeft(4, "0"c)
         lotesAbrasf(protocolo) = {cpfCnpj, numeroLote}
         Return Documento(Sub(w)
                              w.WriteStartElement("EnviarLoteRpsResposta", "http://www.abrasf.org.br/servico_enviar_lote_rps_resposta.xsd")

@@ -19,13 +19,13 @@ Namespace DSFWebServiceNFSe
         End Sub
 
         <SoapDocumentMethodAttribute("enviar", RequestNamespace:="http://localhost:8080/WsNFe2/lote", ResponseNamespace:="http://localhost:8080/WsNFe2/lote", Use:=SoapBindingUse.Literal, ParameterStyle:=SoapParameterStyle.Wrapped)> _
-        Public Function enviar(ByVal mensagemXml As String) As String
-            Return CType(Me.Invoke("enviar", New Object() {mensagemXml})(0), String)
+        Public Function enviar(ByVal xml As String) As String
+            Return CType(Me.Invoke("enviar", New Object() {xml})(0), String)
         End Function
 
         <SoapDocumentMethodAttribute("consultarLote", RequestNamespace:="http://localhost:8080/WsNFe2/lote", ResponseNamespace:="http://localhost:8080/WsNFe2/lote", Use:=SoapBindingUse.Literal, ParameterStyle:=SoapParameterStyle.Wrapped)> _
-        Public Function consultarLote(ByVal mensagemXml As String) As String
-            Return CType(Me.Invoke("consultarLote", New Object() {mensagemXml})(0), String)
+        Public Function consultarLote(ByVal xml As String) As String
+            Return CType(Me.Invoke("consultarLote", New Object() {xml})(0), String)
         End Function
 
     End Class
