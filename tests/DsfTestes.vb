@@ -28,6 +28,10 @@ Public Class DsfTestes
 
         Assert.Equal("CPFCNPJ do Tomador informado inválido.", Assert.Throws(Of LoteRPSInvalidoException)(Function() New DSFLoteRPS(cpfCnpjCurto, Municipio.CampoGrande)).Message)
         Assert.Equal("Itens do RPS não foram informados.", Assert.Throws(Of LoteRPSInvalidoException)(Function() New DSFLoteRPS(semItem, Municipio.CampoGrande)).Message)
+
+        ' The first RPS cut to 1000 characters: past the first 979, short of the 1009 that its fields reach.
+        Dim curto = Alterado("dsf.txt", Function(l) If(l.StartsWith("D920000000001"), l.Substring(0, 1000), l))
+        Assert.Equal("O registro do RPS 0000000001 possui apenas 1000 caracteres, o requerido é 1009 caracteres. Preencha com espaços.", Assert.Throws(Of TamanhoDoRegistroIncorretoException)(Function() New DSFLoteRPS(curto, Municipio.CampoGrande)).Message)
     End Sub
 
     <Fact>

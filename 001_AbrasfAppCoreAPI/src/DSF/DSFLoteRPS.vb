@@ -195,9 +195,8 @@ Public Class DSFLoteRPS
         Dim i As Integer
         For i = 0 To Input.Length - 1
 
-            ' Every line must have at least three characters. Substring throws
-            ' ArgumentOutOfRangeException on a shorter or empty line.
-            If Input(i).Substring(0, 3) = "D91" Then
+            ' Left takes at most three characters, so a blank or shorter line matches no code.
+            If Left(Input(i), 3) = "D91" Then
 
                 ' Header columns: 0-2 record type, 3-12 city code, 13-26 CPF/CNPJ, 27 to end the
                 ' company name. The line must be at least 27 characters long. Only the first D91
@@ -221,7 +220,7 @@ Public Class DSFLoteRPS
         Dim currentLine As Integer = 0
         While currentLine < Input.Length
 
-            Select Case Input(currentLine).Substring(0, 3)
+            Select Case Left(Input(currentLine), 3)
 
                 Case "D92"
 
@@ -233,9 +232,9 @@ Public Class DSFLoteRPS
                     ' Consumes every line up to the next D92, so each D93, D96 and D97 line
                     ' belongs to the most recent D92. The outer loop then sees that D92 without
                     ' advancing. Other codes inside an RPS, including another D91, are ignored.
-                    While currentLine < Input.Length AndAlso Input(currentLine).Substring(0, 3) <> "D92"
+                    While currentLine < Input.Length AndAlso Left(Input(currentLine), 3) <> "D92"
 
-                        Select Case Input(currentLine).Substring(0, 3)
+                        Select Case Left(Input(currentLine), 3)
                             Case "D93" 'Descricao
                                 currentRPS.LerDescricao(Input(currentLine))
                             Case "D96" 'ItemRPS
@@ -548,7 +547,7 @@ Public Class DSFLoteRPS
 
             .WriteStartDocument()
             ' Raiz
-            .WriteStartElement("ns1", "ReqEnvioLoteRPS", schemaLocation)
+            .WriteStartElement("ns1", "ReqEnvioLoteRPS", actionUri)
 
             'atributos
             .WriteAttributeString("xmlns", "ns1", Nothing, actionUri)

@@ -552,8 +552,8 @@ Namespace DSF
             ' The number is read before the length check so the exception can name the receipt.
             Me.NumeroRPS = linhaRegistro.Substring(3, 10)
 
-            If (linhaRegistro.Length < 979) Then
-                Throw New TamanhoDoRegistroIncorretoException(linhaRegistro.Length, 981, Me.NumeroRPS)
+            If (linhaRegistro.Length < 1009) Then
+                Throw New TamanhoDoRegistroIncorretoException(linhaRegistro.Length, 1009, Me.NumeroRPS)
             End If
 
             Me.SerieRPS = linhaRegistro.Substring(13, 10).Trim

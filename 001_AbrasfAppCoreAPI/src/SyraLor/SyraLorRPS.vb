@@ -1036,9 +1036,7 @@ Namespace SyraLor
                 If pNumeroRPS = "" Then
                     Throw New LoteRPSInvalidoException("Número do RPS não informado. Erro no RPS " & pNumeroRPS & ".")
                 End If
-                ' A number above 2147483647 makes CInt throw OverflowException here, although the
-                ' field holds up to 15 digits.
-                If CInt(pNumeroRPS) = 0 Then
+                If CLng(pNumeroRPS) = 0 Then
                     Throw New LoteRPSInvalidoException("Número do RPS não informado. Erro no RPS " & pNumeroRPS & ".")
                 End If
                 If pDataEmissaoRPS = "" Then
@@ -1065,7 +1063,7 @@ Namespace SyraLor
             End If
 
             If pValorDeducoes <> "" Then
-                If pValorDeducoes.Length < 0 Then
+                If CDec(pValorDeducoes) < 0 Then
                     Throw New LoteRPSInvalidoException("O valor das deduções deverá ser superior ou igual a R$ 0,00 (zero). Erro no RPS " & pNumeroRPS & ".")
                 End If
             End If
