@@ -168,6 +168,8 @@ Public Class Main
         For i As Integer = 0 To ProgressBar1.Maximum
             Threading.Thread.Sleep(100)
             ProgressBar1.Value = i
+            ' No messages are pumped during the loop, so the panel and the bar are painted here.
+            Panel1.Refresh()
         Next
         Panel1.Visible = False
         Panel1.SendToBack()
