@@ -3,9 +3,9 @@
 # stubs/ConvergeNET.exe.config; under Xvfb where there is no display.
 set -euo pipefail
 cd "$(dirname "$0")"
-dotnet build 002_ConvergeNET/src/ConvergeNET.vbproj -nologo -v q
+dotnet build ConvergeNET/src/ConvergeNET.vbproj -nologo -v q
 dotnet build stubs/NfseServer/NfseServer.vbproj -nologo -v q
-programa=002_ConvergeNET/src/bin/Debug/net48
+programa=ConvergeNET/src/bin/Debug/net48
 cp stubs/ConvergeNET.exe.config "$programa/"
 mono stubs/NfseServer/bin/Debug/net48/NfseServer.exe 18089 &
 servidor=$!

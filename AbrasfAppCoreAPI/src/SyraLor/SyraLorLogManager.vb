@@ -5,7 +5,7 @@ Imports Log
 Namespace SyraLor
 
     ''' <summary>
-    ''' Reads the ABRASF sends kept in the send log (003_Log) for the Consultar Situação tab.
+    ''' Reads the ABRASF sends kept in Log's send log for the Consultar Situação tab.
     ''' </summary>
     Public Class SyraLorLogManager
 
