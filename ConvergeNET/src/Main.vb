@@ -23,7 +23,7 @@ Public Class Main
 
     Private Sub btnProcessar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnProcessar.Click
         If Not File.Exists(txtArquivo.Text) Then
-            MsgBox("Arquivo de Integração não encontrado. Verifique!", 16, "Notas Fiscais Eletrônicas")
+            MsgBox("Arquivo de Integração não encontrado. Verifique!", MsgBoxStyle.Critical, "Notas Fiscais Eletrônicas")
             Return
         End If
 
@@ -46,10 +46,10 @@ Public Class Main
             CarregaDadosNotas()
 
         Catch e1 As LoteRPSInvalidoException
-            MsgBox(e1.Message, 16, "Notas Fiscais Eletrônicas")
+            MsgBox(e1.Message, MsgBoxStyle.Critical, "Notas Fiscais Eletrônicas")
             Limpar()
         Catch ex As Exception
-            MsgBox(ex.Message, 16, "Notas Fiscais Eletrônicas")
+            MsgBox(ex.Message, MsgBoxStyle.Critical, "Notas Fiscais Eletrônicas")
             Limpar()
         End Try
 
@@ -154,7 +154,7 @@ Public Class Main
             TabControl1.SelectedIndex = 1
 
         Catch ex As Exception
-            MsgBox(ex.Message, 16, "Notas Fiscais Eletrônicas")
+            MsgBox(ex.Message, MsgBoxStyle.Critical, "Notas Fiscais Eletrônicas")
             Limpar()
         End Try
     End Sub
@@ -224,7 +224,7 @@ Public Class Main
             Limpar()
 
         Catch ex As Exception
-            MsgBox(ex.Message, 16, "Notas Fiscais Eletrônicas")
+            MsgBox(ex.Message, MsgBoxStyle.Critical, "Notas Fiscais Eletrônicas")
             Limpar()
         End Try
     End Sub
@@ -244,7 +244,7 @@ Public Class Main
             txtSolucao.Text = e1.Solucao
             txtSit.Text = "Processado com Erro"
         Catch ex As Exception
-            MsgBox(ex.Message, 16, "Notas Fiscais Eletrônicas")
+            MsgBox(ex.Message, MsgBoxStyle.Critical, "Notas Fiscais Eletrônicas")
             Limpar()
         End Try
 
@@ -287,7 +287,7 @@ Public Class Main
             Me.txtSolucaoConsulta.Text = e1.Solucao
             Me.txtSituacaoConsulta.Text = "Processado com Erro"
         Catch ex As Exception
-            MsgBox(ex.Message, 16, "Notas Fiscais Eletrônicas")
+            MsgBox(ex.Message, MsgBoxStyle.Critical, "Notas Fiscais Eletrônicas")
         End Try
 
     End Sub
