@@ -109,13 +109,13 @@ Public Class DSFDeducaoRPS
     Public Function GerarXML() As String
         ' Emits one Deducao element as a string. A new NumberFormatInfo formats with a point, so
         ' 12345.6 becomes "12345.60".
-        Dim strXML As New System.IO.StringWriter
-        Dim xmlDocument As New System.Xml.XmlTextWriter(strXML)
-        Dim fValorServicos As New System.Globalization.NumberFormatInfo
-        fValorServicos.CurrencyDecimalSeparator = "."
+        Dim strWriter As New System.IO.StringWriter
+        Dim xmlWriter As New System.Xml.XmlTextWriter(strWriter)
+        Dim nfi As New System.Globalization.NumberFormatInfo
+        nfi.CurrencyDecimalSeparator = "."
 
 
-        With xmlDocument
+        With xmlWriter
             .WriteStartElement("Deducao")
             .WriteElementString("DeducaoPor", Me.DeducaoPor)
             .WriteElementString("TipoDeducao", Me.TipoDeducao)
@@ -123,9 +123,9 @@ Public Class DSFDeducaoRPS
             ' CInt drops leading zeros ("0000000042" becomes "42") and throws on non-numeric text,
             ' so Validar should run first.
             .WriteElementString("NumeroNFReferencia", CStr(CInt(Me.NumeroNFReferencia)))
-            .WriteElementString("ValorTotalReferencia", CDec(Me.ValorTotalReferencia).ToString("0.00", fValorServicos))
-            .WriteElementString("PercentualDeduzir", CDec(Me.PercentualDeduzir).ToString("0.00", fValorServicos))
-            .WriteElementString("ValorDeduzir", CDec(Me.ValorDeduzir).ToString("0.00", fValorServicos))
+            .WriteElementString("ValorTotalReferencia", CDec(Me.ValorTotalReferencia).ToString("0.00", nfi))
+            .WriteElementString("PercentualDeduzir", CDec(Me.PercentualDeduzir).ToString("0.00", nfi))
+            .WriteElementString("ValorDeduzir", CDec(Me.ValorDeduzir).ToString("0.00", nfi))
             .WriteFullEndElement()
             ' Close flushes the writer so the whole element is in the StringWriter before it is
             ' read.
@@ -133,7 +133,7 @@ Public Class DSFDeducaoRPS
 
         End With
 
-        Return strXML.ToString
+        Return strWriter.ToString
     End Function
 
 
@@ -141,8 +141,8 @@ Public Class DSFDeducaoRPS
     Public Function Validar() As Boolean
         ' Never returns False, because every failed check throws LoteRPSInvalidoException. Passing
         ' checks rewrite the fields in normalized form, which changes what GerarXML emits.
-        Dim DDec As Decimal
-        Dim DInt As Integer
+        Dim valorDecimal As Decimal
+        Dim valorInteiro As Integer
 
         If pDeducaoPor.Length = 0 Then
             Throw New LoteRPSInvalidoException("Campo Dedução Por inválido.")
@@ -162,29 +162,29 @@ Public Class DSFDeducaoRPS
         End If
         ' Ten digits can exceed Integer.MaxValue (2147483647), so a value such as "9999999999" is
         ' rejected here.
-        If Not Integer.TryParse(pNumeroNFReferencia, DInt) Then
+        If Not Integer.TryParse(pNumeroNFReferencia, valorInteiro) Then
             Throw New LoteRPSInvalidoException("Número da NF de Referência da Dedução do RPS inválido.")
         End If
         ' Stored without leading zeros, so "0000000042" becomes "42".
-        pNumeroNFReferencia = CStr(DInt)
+        pNumeroNFReferencia = CStr(valorInteiro)
 
 
-        If Not Decimal.TryParse(pValorTotalReferencia, DDec) Then
+        If Not Decimal.TryParse(pValorTotalReferencia, valorDecimal) Then
             Throw New LoteRPSInvalidoException("Valor Total da NF de Referência da Dedução do RPS inválido.")
         End If
         ' CStr writes the value back in current-culture form, and GerarXML parses it again with
         ' CDec.
-        pValorTotalReferencia = CStr(DDec)
+        pValorTotalReferencia = CStr(valorDecimal)
 
-        If Not Decimal.TryParse(pPercentualDeduzir, DDec) Then
+        If Not Decimal.TryParse(pPercentualDeduzir, valorDecimal) Then
             Throw New LoteRPSInvalidoException("Percentual a deduzir da Dedução do RPS inválido.")
         End If
-        pPercentualDeduzir = CStr(DDec)
+        pPercentualDeduzir = CStr(valorDecimal)
 
-        If Not Decimal.TryParse(pValorDeduzir, DDec) Then
+        If Not Decimal.TryParse(pValorDeduzir, valorDecimal) Then
             Throw New LoteRPSInvalidoException("Valor a Deduzir da Dedução do RPS inválido.")
         End If
-        pValorDeduzir = CStr(DDec)
+        pValorDeduzir = CStr(valorDecimal)
 
         Return True
     End Function

@@ -81,24 +81,24 @@ Public Class DSFItemRPS
 
     'Este método gera o XML de envio do lote para o verificador
     Public Function GerarXML() As String
-        Dim strXML As New System.IO.StringWriter
-        Dim xmlDocument As New System.Xml.XmlTextWriter(strXML)
-        Dim fValorServicos As New System.Globalization.NumberFormatInfo
-        fValorServicos.CurrencyDecimalSeparator = "."
+        Dim strWriter As New System.IO.StringWriter
+        Dim xmlWriter As New System.Xml.XmlTextWriter(strWriter)
+        Dim nfi As New System.Globalization.NumberFormatInfo
+        nfi.CurrencyDecimalSeparator = "."
 
-        With xmlDocument
+        With xmlWriter
             .WriteStartElement("Item")
             .WriteElementString("DiscriminacaoServico", DiscriminacaoServico)
             ' Written as stored, so "05" stays "05" unless Validar has already rewritten it as
             ' "5".
             .WriteElementString("Quantidade", Quantidade)
-            .WriteElementString("ValorUnitario", CDec(ValorUnitario).ToString("0.00", fValorServicos))
-            .WriteElementString("ValorTotal", CDec(ValorTotal).ToString("0.00", fValorServicos))
+            .WriteElementString("ValorUnitario", CDec(ValorUnitario).ToString("0.00", nfi))
+            .WriteElementString("ValorTotal", CDec(ValorTotal).ToString("0.00", nfi))
             .WriteFullEndElement()
             .Close()
         End With
 
-        Return strXML.ToString
+        Return strWriter.ToString
     End Function
 
 
@@ -106,8 +106,8 @@ Public Class DSFItemRPS
     Public Function Validar() As Boolean
         ' Throws LoteRPSInvalidoException at the first bad field instead of returning False. On
         ' success it normalizes the fields in place.
-        Dim DDec As Decimal
-        Dim DInt As Integer
+        Dim valorDecimal As Decimal
+        Dim valorInteiro As Integer
 
         If pDiscriminacaoServico.Trim.Length = 0 Then
             Throw New LoteRPSInvalidoException("Discriminação do Item de Serviço do RPS não informada.")
@@ -116,23 +116,23 @@ Public Class DSFItemRPS
         If pQuantidade.Length = 0 Then
             Throw New LoteRPSInvalidoException("A quantidade do Item de Serviço do RPS não foi informada.")
         End If
-        If Not Integer.TryParse(pQuantidade, DInt) Then
+        If Not Integer.TryParse(pQuantidade, valorInteiro) Then
             Throw New LoteRPSInvalidoException("Quantidade do Item de Serviço do RPS inválida.")
         End If
         ' Leading zeros are removed, so "07" becomes "7".
-        pQuantidade = CStr(DInt)
+        pQuantidade = CStr(valorInteiro)
 
 
-        If Not Decimal.TryParse(pValorUnitario, DDec) Then
+        If Not Decimal.TryParse(pValorUnitario, valorDecimal) Then
             Throw New LoteRPSInvalidoException("Valor Unitário do Item de Serviço do RPS inválido.")
         End If
         ' Stored back in current-culture form, and GerarXML reads it with CDec.
-        pValorUnitario = CStr(DDec)
+        pValorUnitario = CStr(valorDecimal)
 
-        If Not Decimal.TryParse(pValorTotal, DDec) Then
+        If Not Decimal.TryParse(pValorTotal, valorDecimal) Then
             Throw New LoteRPSInvalidoException("Valor Total do Item de Serviço do RPS inválido.")
         End If
-        pValorTotal = CStr(DDec)
+        pValorTotal = CStr(valorDecimal)
 
 
         Return True
