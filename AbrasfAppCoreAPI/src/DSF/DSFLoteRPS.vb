@@ -422,22 +422,22 @@ Public Class DSFLoteRPS
         Dim stringwriter As New StringWriter
         Dim xmlWriter As New XmlTextWriter(stringwriter)
 
-        Dim actionUri As String = "http://localhost:8080/WsNFe2/lote"
-        Dim AtributosUri As String = "http://localhost:8080/WsNFe2/tp"
+        Dim loteUri As String = "http://localhost:8080/WsNFe2/lote"
+        Dim tiposUri As String = "http://localhost:8080/WsNFe2/tp"
         Dim instanceUri As String = "http://www.w3.org/2001/XMLSchema-instance"
-        Dim SchemaUri As String = "http://localhost:8080/WsNFe2/lote http://localhost:8080/WsNFe2/xsd/ReqConsultaLote.xsd"
+        Dim schemaLocation As String = "http://localhost:8080/WsNFe2/lote http://localhost:8080/WsNFe2/xsd/ReqConsultaLote.xsd"
 
         With xmlWriter
 
             .WriteStartDocument()
 
-            .WriteStartElement("ns1", "ReqConsultaLote", actionUri)
+            .WriteStartElement("ns1", "ReqConsultaLote", loteUri)
             ' The prefix ns1 is bound to the element namespace. The xmlns attributes also declare
             ' the tipos and xsi prefixes on the root element.
-            .WriteAttributeString("xmlns", "ns1", Nothing, actionUri)
-            .WriteAttributeString("xmlns", "tipos", Nothing, AtributosUri)
+            .WriteAttributeString("xmlns", "ns1", Nothing, loteUri)
+            .WriteAttributeString("xmlns", "tipos", Nothing, tiposUri)
             .WriteAttributeString("xmlns", "xsi", Nothing, instanceUri)
-            .WriteAttributeString("xsi", "schemaLocation", Nothing, SchemaUri)
+            .WriteAttributeString("xsi", "schemaLocation", Nothing, schemaLocation)
 
             ' Cabecalho and its children are written without a namespace.
             .WriteStartElement("Cabecalho")
@@ -530,30 +530,28 @@ Public Class DSFLoteRPS
 
         Dim stringwriter As New StringWriter
         Dim xmlWriter As New XmlTextWriter(stringwriter)
-        Dim xml As String
 
         ' A new NumberFormatInfo uses "." as the decimal separator whatever the machine culture
         ' is, so 1234.5 is written as "1234.50".
         Dim nfi As New NumberFormatInfo
 
-        Dim actionUri As String = "http://localhost:8080/WsNFe2/lote"
-        Dim AtributosUri As String = "http://localhost:8080/WsNFe2/tp"
+        Dim loteUri As String = "http://localhost:8080/WsNFe2/lote"
+        Dim tiposUri As String = "http://localhost:8080/WsNFe2/tp"
         Dim instanceUri As String = "http://www.w3.org/2001/XMLSchema-instance"
-        Dim SchemaUri As String = "http://localhost:8080/WsNFe2/lote http://localhost:8080/WsNFe2/xsd/ReqEnvioLoteRPS.xsd"
-        Dim schemaLocation As String = "http://localhost:8080/WsNFe2/xsd/ReqEnvioLoteRPS.xsd"
+        Dim schemaLocation As String = "http://localhost:8080/WsNFe2/lote http://localhost:8080/WsNFe2/xsd/ReqEnvioLoteRPS.xsd"
 
         Dim rps As DSFRPS
         With xmlWriter
 
             .WriteStartDocument()
             ' Raiz
-            .WriteStartElement("ns1", "ReqEnvioLoteRPS", actionUri)
+            .WriteStartElement("ns1", "ReqEnvioLoteRPS", loteUri)
 
             'atributos
-            .WriteAttributeString("xmlns", "ns1", Nothing, actionUri)
-            .WriteAttributeString("xmlns", "tipos", Nothing, AtributosUri)
+            .WriteAttributeString("xmlns", "ns1", Nothing, loteUri)
+            .WriteAttributeString("xmlns", "tipos", Nothing, tiposUri)
             .WriteAttributeString("xmlns", "xsi", Nothing, instanceUri)
-            .WriteAttributeString("xsi", "schemaLocation", Nothing, SchemaUri)
+            .WriteAttributeString("xsi", "schemaLocation", Nothing, schemaLocation)
 
             ' Cabeçalho
             .WriteStartElement("Cabecalho")
@@ -608,9 +606,7 @@ Public Class DSFLoteRPS
         End If
 
         'Assina documento
-        xml = Assinar(x509, stringwriter.ToString.Normalize)
-
-        Return xml
+        Return Assinar(x509, stringwriter.ToString.Normalize)
 
     End Function
 
@@ -694,8 +690,7 @@ Public Class DSFLoteRPS
         sucesso = Boolean.Parse(xmlRetorno.SelectSingleNode("ns1:RetornoEnvioLoteRPS/Cabecalho/Sucesso", nsm).InnerText)
 
         If sucesso Then
-            Dim retorno As New DSFWebServiceEnvioRetorno(xmlRetorno)
-            Return retorno
+            Return New DSFWebServiceEnvioRetorno(xmlRetorno)
         Else
             Throw New ErroNoEnvioDSFWebServiceException(xmlRetorno)
         End If
