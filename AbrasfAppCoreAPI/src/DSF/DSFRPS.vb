@@ -542,9 +542,6 @@ Namespace DSF
         ''' </summary>
         Public Sub New(ByVal linhaRegistro As String, ByVal lote As DSFLoteRPS)
 
-            Dim nfi As Globalization.NumberFormatInfo = New Globalization.NumberFormatInfo()
-            nfi.CurrencyDecimalSeparator = "."
-
             ListaItens = New List(Of DSFItemRPS)
             ListaDeducoes = New List(Of DSFDeducaoRPS)
 
@@ -1207,7 +1204,6 @@ Namespace DSF
         ''' </summary>
         Public Function GerarAssinatura() As String
 
-            Dim dataAuxiliar As Date
             ' The signature input is fixed-width: 11-digit registration, series padded to 5,
             ' 12-digit number, yyyyMMdd date, 2-character taxation, 1-character status, S/N flag,
             ' 15-digit net value, 15-digit deductions, 10-digit activity code and 14-digit
@@ -1243,9 +1239,7 @@ Namespace DSF
             ' here it is padded again to 12 digits: 123 becomes 000000000123.
             strAssinatura.Append(CInt(pNumeroRPS).ToString("000000000000"))
             ' Only the date part enters the signature, and the time is dropped.
-            dataAuxiliar = Date.Parse(pDataEmissaoRPS)
-
-            strAssinatura.Append(dataAuxiliar.ToString("yyyyMMdd"))
+            strAssinatura.Append(Date.Parse(pDataEmissaoRPS).ToString("yyyyMMdd"))
             strAssinatura.Append(pTributacao.PadRight(2))
             strAssinatura.Append(pSituacaoRPS)
             ' Only "A" maps to "N". Every other collection type, blank included, gives "S".
@@ -1254,8 +1248,8 @@ Namespace DSF
             ' decimal separator and 2 decimals, and removing the comma leaves 15 digits: 1234,5
             ' becomes 000000000123450. This relies on the current culture writing a comma as the
             ' decimal separator.
-            strAssinatura.Append(CDec(ValorServicos - ValorDeducoes).ToString("0000000000000.00").Replace(",", ""))
-            strAssinatura.Append(CDec(ValorDeducoes).ToString("0000000000000.00").Replace(",", ""))
+            strAssinatura.Append((ValorServicos - ValorDeducoes).ToString("0000000000000.00").Replace(",", ""))
+            strAssinatura.Append(ValorDeducoes.ToString("0000000000000.00").Replace(",", ""))
 
             ' This left-pads with zeros to 10. The Substring always takes the last 10 characters,
             ' so "1234" gives 0000001234 and a longer code keeps its last 10.
@@ -1274,7 +1268,7 @@ Namespace DSF
 
         End Function
 
-#Region "Proriedades calculadas"
+#Region "Propriedades calculadas"
 
         Dim pValorServicos As Decimal
         Dim pValorServicosSetado As Boolean = False
