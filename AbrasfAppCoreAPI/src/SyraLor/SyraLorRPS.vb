@@ -574,7 +574,7 @@ Namespace SyraLor
             pOptanteSimplesNacionalRPS = CInt(IIf(linhaRegistro.Substring(40, 1).Trim() = "", 0, linhaRegistro.Substring(40, 1)))
             pIncentivadorCulturalRPS = CInt(IIf(linhaRegistro.Substring(41, 1).Trim() = "", 0, linhaRegistro.Substring(41, 1)))
             ' Status is not part of the record; the constructor always sets 1.
-            pStatusRPS = CStr(1)
+            pStatusRPS = "1"
             ' Amounts are 17 digits with two implied decimals: the first 15 are the integer part
             ' and the last 2 the cents. They are joined with a comma so CDec reads them under a
             ' culture whose decimal separator is a comma. For example, "00000000000123456" becomes
@@ -594,9 +594,9 @@ Namespace SyraLor
             ' not a digit.
             If (CDbl(pIssRetido) = 1) Then
                 pValorISSRetido = CDec(IIf(linhaRegistro.Substring(162, 17).Trim() = "", 0, linhaRegistro.Substring(162, 15) & "," & linhaRegistro.Substring(177, 2)))
-                pValorISS = CStr(0)
+                pValorISS = "0"
             Else
-                pValorISSRetido = CStr(0)
+                pValorISSRetido = "0"
                 pValorISS = CDec(IIf(linhaRegistro.Substring(162, 17).Trim() = "", 0, linhaRegistro.Substring(162, 15) & "," & linhaRegistro.Substring(177, 2)))
             End If
 
@@ -849,7 +849,7 @@ Namespace SyraLor
                     .WriteElementString("Numero", ns, pNumeroTomador)
                 End If
 
-                If pComplementoTomador.ToString.Length > 0 Then
+                If pComplementoTomador.Length > 0 Then
                     .WriteElementString("Complemento", ns, pComplementoTomador)
                 End If
 
