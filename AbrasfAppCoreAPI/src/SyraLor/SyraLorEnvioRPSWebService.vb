@@ -3,8 +3,6 @@ Imports System.Xml
 Imports System.IO
 Imports AbrasfAppCoreAPI.Exceptions
 Imports AbrasfAppCoreAPI.ClassesBase
-Imports AbrasfAppCoreAPI.Exceptions.AssinaturaExceptions
-Imports AbrasfAppCoreAPI.Exceptions.SyraLorExceptions
 Imports AbrasfAppCoreAPI.SyraLorLoteRPS
 
 Namespace SyraLor
@@ -63,24 +61,24 @@ Public Class SyraLorEnvioRPSWebService
         Dim xml As New StringWriter
         Dim xmlWriter As New XmlTextWriter(xml)
 
-        Dim cns1 As String = My.Resources.SyraLorConsultarSituacaoLoteRPSSchemaUri
-        Dim cns2 As String = My.Resources.SyraLorTiposComplexosSchemaUri
+        Dim nsConsulta As String = My.Resources.SyraLorConsultarSituacaoLoteRPSSchemaUri
+        Dim nsTipos As String = My.Resources.SyraLorTiposComplexosSchemaUri
 
         With xmlWriter
             .WriteStartDocument()
-            .WriteStartElement("ConsultarSituacaoLoteRpsEnvio", cns1)
+            .WriteStartElement("ConsultarSituacaoLoteRpsEnvio", nsConsulta)
 
-            .WriteStartElement("Prestador", cns1)
-            ' The "tc" prefix is bound to cns2 here, so Cpf and Cnpj below are written in that
+            .WriteStartElement("Prestador", nsConsulta)
+            ' The "tc" prefix is bound to nsTipos here, so Cpf and Cnpj below are written in that
             ' namespace.
-            .WriteStartElement("tc", "CpfCnpj", cns2)
+            .WriteStartElement("tc", "CpfCnpj", nsTipos)
 
             ' Only length decides: 11 characters gives Cpf (e.g. "12345678901"), any other length
             ' gives Cnpj. A Nothing value fails on .Length.
             If cnpjLote.Length = 11 Then
-                .WriteElementString("Cpf", cns2, cnpjLote)
+                .WriteElementString("Cpf", nsTipos, cnpjLote)
             Else
-                .WriteElementString("Cnpj", cns2, cnpjLote)
+                .WriteElementString("Cnpj", nsTipos, cnpjLote)
             End If
 
             .WriteEndElement() '/CpfCnpj
@@ -88,7 +86,7 @@ Public Class SyraLorEnvioRPSWebService
             .WriteEndElement() '/Prestador
 
             ' With no namespace argument, Protocolo takes the default namespace in scope, which is
-            ' cns1.
+            ' nsConsulta.
             .WriteElementString("Protocolo", protocolo)
 
             .WriteEndElement() '/ConsultarSituacaoLoteRpsEnvio
