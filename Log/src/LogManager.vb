@@ -34,24 +34,24 @@ Public Class LogManager
     End Sub
 
     Public Shared Function GetLog() As LogManager
-        Dim LogManager As LogManager
+        Dim envios As LogManager
 
         If System.IO.File.Exists(LogManager.filePath) Then
             Dim fs As New FileStream(LogManager.filePath, FileMode.Open)
             Dim formatador As New BinaryFormatter
             formatador.Binder = New TiposPermitidosBinder
             Try
-                LogManager = formatador.Deserialize(fs)
+                envios = formatador.Deserialize(fs)
             Catch ex As Exception
                 ' An unreadable file gives an empty log, and the next Salvar overwrites it.
-                LogManager = New LogManager
+                envios = New LogManager
             End Try
             fs.Close()
         Else
-            LogManager = New LogManager
+            envios = New LogManager
         End If
 
-        Return LogManager
+        Return envios
     End Function
 
 
