@@ -33,7 +33,7 @@ Partial Class Main
         Me.txtNrLote = New System.Windows.Forms.TextBox()
         Me.dgRPS = New System.Windows.Forms.DataGridView()
         Me.NrRPS = New System.Windows.Forms.DataGridViewTextBoxColumn()
-        Me.CpfCnpfTOmador = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        Me.CpfCnpjTomador = New System.Windows.Forms.DataGridViewTextBoxColumn()
         Me.RzSocial = New System.Windows.Forms.DataGridViewTextBoxColumn()
         Me.Vl_liquido = New System.Windows.Forms.DataGridViewTextBoxColumn()
         Me.Vl_imposto = New System.Windows.Forms.DataGridViewTextBoxColumn()
@@ -236,7 +236,7 @@ Partial Class Main
         Me.dgRPS.AllowUserToAddRows = False
         Me.dgRPS.AllowUserToDeleteRows = False
         Me.dgRPS.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
-        Me.dgRPS.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.NrRPS, Me.CpfCnpfTOmador, Me.RzSocial, Me.Vl_liquido, Me.Vl_imposto, Me.Retido, Me.Al, Me.dtEmissao})
+        Me.dgRPS.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.NrRPS, Me.CpfCnpjTomador, Me.RzSocial, Me.Vl_liquido, Me.Vl_imposto, Me.Retido, Me.Al, Me.dtEmissao})
         Me.dgRPS.Cursor = System.Windows.Forms.Cursors.Arrow
         Me.dgRPS.GridColor = System.Drawing.SystemColors.ControlDarkDark
         Me.dgRPS.Location = New System.Drawing.Point(9, 97)
@@ -255,13 +255,13 @@ Partial Class Main
         Me.NrRPS.ReadOnly = True
         Me.NrRPS.Width = 50
         '
-        'CpfCnpfTOmador
+        'CpfCnpjTomador
         '
-        Me.CpfCnpfTOmador.DataPropertyName = "CpfCnpjTomador"
-        Me.CpfCnpfTOmador.HeaderText = "CPF/CNPJ Tomador"
-        Me.CpfCnpfTOmador.Name = "CpfCnpfTOmador"
-        Me.CpfCnpfTOmador.ReadOnly = True
-        Me.CpfCnpfTOmador.Width = 120
+        Me.CpfCnpjTomador.DataPropertyName = "CpfCnpjTomador"
+        Me.CpfCnpjTomador.HeaderText = "CPF/CNPJ Tomador"
+        Me.CpfCnpjTomador.Name = "CpfCnpjTomador"
+        Me.CpfCnpjTomador.ReadOnly = True
+        Me.CpfCnpjTomador.Width = 120
         '
         'RzSocial
         '
@@ -1037,7 +1037,7 @@ Partial Class Main
     Friend WithEvents dgRPS As System.Windows.Forms.DataGridView
     Friend WithEvents SyraLorRPSBindingSource As System.Windows.Forms.BindingSource
     Friend WithEvents NrRPS As System.Windows.Forms.DataGridViewTextBoxColumn
-    Friend WithEvents CpfCnpfTOmador As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents CpfCnpjTomador As System.Windows.Forms.DataGridViewTextBoxColumn
     Friend WithEvents RzSocial As System.Windows.Forms.DataGridViewTextBoxColumn
     Friend WithEvents Vl_liquido As System.Windows.Forms.DataGridViewTextBoxColumn
     Friend WithEvents Vl_imposto As System.Windows.Forms.DataGridViewTextBoxColumn
