@@ -11,9 +11,9 @@ Public Class Cidades
     If Not cbxCidade.SelectedItem Is Nothing Then
       Dim cidadeEnvio As String = CType(cbxCidade.SelectedItem, String)
 
-      Dim fs As New StringWriter
+      Dim sw As New StringWriter
 
-      Dim writer As New XmlTextWriter(fs)
+      Dim writer As New XmlTextWriter(sw)
 
       With writer
         .WriteStartDocument()
@@ -21,7 +21,7 @@ Public Class Cidades
       End With
 
       Dim xdoc As New XmlDocument
-      xdoc.LoadXml(fs.ToString)
+      xdoc.LoadXml(sw.ToString)
       xdoc.Save(My.Application.Info.DirectoryPath & "\cidades.xml")
 
       ' Must be set before Close, or FormClosed treats the choice as skipped.
